@@ -32,6 +32,8 @@ Module mdlMain
                         frm = New frmImportPhoto_GD()
                     Case "/autodl"
                         frm = New frmImportPhoto_GD_auto()
+                    Case "/menu"
+                        frm = New frmMain()
                     Case Else
                         Exit Sub
                 End Select

@@ -395,6 +395,7 @@ Friend Module mdlPMRegConst
     Public Const DEF_CLOUD_DLSUCCESS As Integer = 0
     Public Const KEY_CLOUD_USERINFO_N As String = "PMUseN"      ' ユーザー登録(氏名)
     Public Const KEY_CLOUD_USERINFO_E As String = "PMUseE"      ' ユーザー登録(メールアドレス)
+    Public Const KEY_CLOUD_DRIVEBASEURI As String = "DriveBaseUri"  ' Driveの接続先(未設定時はGoogle)
     ' Proxy
     Public Const KEY_CLOUD_PROXYSERVERNAME As String = "proxySN"    ' プロキシサーバ名
     Public Const KEY_CLOUD_PROXYPORTNUMBER As String = "proxyPN"    ' プロキシポート番号
