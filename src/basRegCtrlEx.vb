@@ -86,7 +86,7 @@ Module basRegCtrlEx
         On Error Resume Next
         ' Always REG_SZ, so numbers are stored as text and the GetRegValue readers parse them
         ' back.
-        SetRegValue = basRegCtrl2.SetKeyValue(basRegCtrl2.EnumRegKeyHandle.HKEY_CURRENT_USER, "SOFTWARE\BrateTro\PhotoManager\17.0\" & Section, Key, Setting, Microsoft.Win32.RegistryValueKind.String)
+        SetRegValue = basRegCtrl2.SetKeyValue(basRegCtrl2.EnumRegKeyHandle.HKEY_CURRENT_USER, "SOFTWARE\BrateTro\PhotoManager\17.0\" & Section, Key, CStr(Setting), Microsoft.Win32.RegistryValueKind.String)
         On Error GoTo 0
     End Function
 End Module

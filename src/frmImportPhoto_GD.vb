@@ -268,6 +268,8 @@ Public Class frmImportPhoto_GD
 
             Next
             mProgress.Hide()
+            ' Enabled again for the Close below: a disabled form does not close under Mono.
+            Me.Enabled = True
         Else
             MessageBox.Show(Me, "「Googleドライブ」の連携する工事データに写真が見つかりませんでした。", dlgTitle,
                                 MessageBoxButtons.OK, MessageBoxIcon.Information)
