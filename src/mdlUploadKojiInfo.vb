@@ -37,6 +37,7 @@ Module mdlUploadKojiInfo
                 'アップロード処理
                 Dim request = service.Files.Create(Uploadfile, fs, MimeType)
                 request.Upload()
+                fs.Close()
                 Return True
             Catch ex As Exception
                 Uploadfile = Nothing
@@ -77,6 +78,7 @@ Module mdlUploadKojiInfo
                 'アップロード処理
                 Dim request = service.Files.Update(Uploadfile, id, fs, MimeType)
                 request.Upload()
+                fs.Close()
                 Return True
             Catch ex As Exception
                 Uploadfile = Nothing
