@@ -1,0 +1,135 @@
+Imports System.Text
+
+''' <summary>
+''' Each cloud job as Main or the menu starts it, against the Drive stand-in.
+''' </summary>
+Public Class CloudJobTests
+
+    Private Const PROJECT As String = "KojiA"
+
+    <Fact>
+    Public Sub Upload_SendsTheProjectFilesThenUpdatesThemInPlace()
+        Using drive As New DriveStandIn(), local As New ProjectFolder(PROJECT)
+            Dim files As String = Path.Combine(local.Folder, "CLOUD", "files")
+            For Each name As String In {"Kinfodata.csv", "Minfodata.csv", "fig.zip", "KokubanFile.xml", "KokubanDesign.zip"}
+                WriteText(files, name, "1:" & name)
+            Next
+
+            Dim texts As List(Of String) = RunMain("/ul")
+
+            Dim uploaded As String = drive.PathOf("工事データ/" & PROJECT & "/CLOUD/files")
+            Assert.Equal({"Kinfodata.csv", "KokubanFile.xml", "Minfodata.csv", "fig.zip"}, Listing(uploaded))
+            Assert.Equal("1:Kinfodata.csv", File.ReadAllText(Path.Combine(uploaded, "Kinfodata.csv")))
+            Assert.Equal({"KokubanDesign.zip"}, Listing(drive.PathOf("工事データ/黒板レイアウト")))
+            Assert.StartsWith("工事情報ファイルを「Googleドライブ」にアップロードしました。", Assert.Single(texts))
+            Dim sjis As Encoding = Encoding.GetEncoding(932)
+            Assert.Equal(DriveStandIn.EMAIL, sjis.GetString(CType(GetRegValue(SECTION_CLOUD_MAIN, KEY_CLOUD_USERINFO_E, Nothing), Byte())))
+            Assert.Equal(DriveStandIn.NAME, sjis.GetString(CType(GetRegValue(SECTION_CLOUD_MAIN, KEY_CLOUD_USERINFO_N, Nothing), Byte())))
+
+            ' A second run updates the same Drive files.
+            For Each name As String In {"Kinfodata.csv", "KokubanDesign.zip"}
+                WriteText(files, name, "2:" & name)
+            Next
+            RunMain("/ul")
+
+            Assert.Equal({"Kinfodata.csv", "KokubanFile.xml", "Minfodata.csv", "fig.zip"}, Listing(uploaded))
+            Assert.Equal("2:Kinfodata.csv", File.ReadAllText(Path.Combine(uploaded, "Kinfodata.csv")))
+            Assert.Equal("2:KokubanDesign.zip", File.ReadAllText(drive.PathOf("工事データ/黒板レイアウト/KokubanDesign.zip")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Upload_WithoutKinfodata_SaysSoAndSendsNothing()
+        Using drive As New DriveStandIn(), local As New ProjectFolder(PROJECT)
+            WriteText(Path.Combine(local.Folder, "CLOUD", "files"), "Minfodata.csv", "m")
+
+            Dim texts As List(Of String) = RunMain("/ul")
+
+            Assert.Equal({"「Googleドライブ」にアップロードするファイルがありません。"}, texts)
+            Assert.Empty(Listing(drive.Folder))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Download_BringsThePhotosHomeAndMovesThemAside()
+        Using drive As New DriveStandIn(), local As New ProjectFolder(PROJECT)
+            Dim cloud As String = drive.PathOf("工事データ/" & PROJECT & "/CLOUD")
+            WriteText(cloud, "p1.jpg", "drive p1")
+            WriteText(cloud, "p2.jpg", "drive p2")
+            WriteText(Path.Combine(local.Folder, "CLOUD"), "p1.jpg", "local p1")
+            SetRegValue(SECTION_CLOUD_MAIN, KEY_CLOUD_DLSUCCESS, 0)
+
+            Dim texts As List(Of String) = RunMain("/dl")
+
+            Assert.Empty(texts)
+            Dim home As String = Path.Combine(local.Folder, "CLOUD")
+            Assert.Equal({"files/", "p1-1.jpg", "p1.jpg", "p2.jpg"}, Listing(home))
+            Assert.Equal("local p1", File.ReadAllText(Path.Combine(home, "p1.jpg")))
+            Assert.Equal("drive p1", File.ReadAllText(Path.Combine(home, "p1-1.jpg")))
+            Assert.Equal({"downloaded/"}, Listing(cloud))
+            Assert.Equal({"p1.jpg", "p2.jpg"}, Listing(Path.Combine(cloud, "downloaded")))
+            Assert.Equal("1", GetRegValue(SECTION_CLOUD_MAIN, KEY_CLOUD_DLSUCCESS, ""))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Download_WithoutTheProjectOnDrive_SaysSoAndRecordsFailure()
+        Using drive As New DriveStandIn(), local As New ProjectFolder(PROJECT)
+            Directory.CreateDirectory(drive.PathOf("工事データ/OtherKoji/CLOUD"))
+            SetRegValue(SECTION_CLOUD_MAIN, KEY_CLOUD_DLSUCCESS, 1)
+
+            Dim texts As List(Of String) = RunMain("/dl")
+
+            Assert.Equal({"「Googleドライブ」に連携する工事データが見つかりませんでした。"}, texts)
+            Assert.Equal("0", GetRegValue(SECTION_CLOUD_MAIN, KEY_CLOUD_DLSUCCESS, ""))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PictureUpload_SendsThePngFilesOfItsFolder()
+        Dim workFolder As String = NewTempFolder()
+        Dim previous As String = Environment.CurrentDirectory
+        Using drive As New DriveStandIn(), local As New ProjectFolder(PROJECT)
+            Try
+                ' Under Mono the fixed Windows folder is one name in the current folder for
+                ' listing, and nested folders for opening: both lead to the same files.
+                Shell("cd '" & workFolder & "' && mkdir 'C:\Users\user\Desktop\imagechange' && mkdir -p C:/Users/user/Desktop && " &
+                      "ln -s ""$PWD/C:\Users\user\Desktop\imagechange"" C:/Users/user/Desktop/imagechange")
+                Dim pictures As String = Path.Combine(workFolder, "C:/Users/user/Desktop/imagechange")
+                WriteText(pictures, "a.png", "png a")
+                WriteText(pictures, "b.png", "png b")
+                WriteText(pictures, "note.txt", "not a picture")
+                Directory.CreateDirectory(drive.PathOf("工事データ"))
+                Environment.CurrentDirectory = workFolder
+
+                Dim texts As List(Of String) = RunUi(Sub(a) Call New frmUploadFIGfiles().ShowDialog())
+
+                Assert.Empty(texts)
+                Dim uploaded As String = drive.PathOf("工事データ/" & PROJECT & "/CLOUD/files")
+                Assert.Equal({"a.png", "b.png"}, Listing(uploaded))
+                Assert.Equal("png b", File.ReadAllText(Path.Combine(uploaded, "b.png")))
+            Finally
+                Environment.CurrentDirectory = previous
+                Shell("rm -rf '" & workFolder & "'")
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SignInForm_ReusesTheStoredSignInAndShowsItsResources()
+        Using drive As New DriveStandIn()
+            Dim form As frmAuthentication = Nothing
+            RunUi(Sub(a)
+                      form = New frmAuthentication()
+                      a.OnTick = Sub() If service IsNot Nothing Then form.Close()
+                      form.ShowDialog()
+                  End Sub)
+
+            Assert.NotNull(service)
+            Assert.True(resultOAuth2 > 0)
+            Assert.Equal("認証", form.Text)
+            Assert.Equal("ログイン", form.btnlogin.Text)
+        End Using
+    End Sub
+
+End Class
