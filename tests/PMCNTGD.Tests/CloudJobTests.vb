@@ -57,7 +57,7 @@ Public Class CloudJobTests
             WriteText(cloud, "p1.jpg", "drive p1")
             WriteText(cloud, "p2.jpg", "drive p2")
             WriteText(Path.Combine(local.Folder, "CLOUD"), "p1.jpg", "local p1")
-            SetRegValue(SECTION_CLOUD_MAIN, KEY_CLOUD_DLSUCCESS, 0)
+            SetRegValue(SECTION_CLOUD_MAIN, KEY_CLOUD_DLSUCCESS, "0")
 
             Dim texts As List(Of String) = RunMain("/dl")
 
@@ -76,7 +76,7 @@ Public Class CloudJobTests
     Public Sub Download_WithoutTheProjectOnDrive_SaysSoAndRecordsFailure()
         Using drive As New DriveStandIn(), local As New ProjectFolder(PROJECT)
             Directory.CreateDirectory(drive.PathOf("工事データ/OtherKoji/CLOUD"))
-            SetRegValue(SECTION_CLOUD_MAIN, KEY_CLOUD_DLSUCCESS, 1)
+            SetRegValue(SECTION_CLOUD_MAIN, KEY_CLOUD_DLSUCCESS, "1")
 
             Dim texts As List(Of String) = RunMain("/dl")
 

@@ -33,6 +33,7 @@ Public Module Ui
         t.SetApartmentState(ApartmentState.STA)
         t.Start()
         If Not t.Join(seconds * 1000) Then
+            t.Abort()
             Throw New TimeoutException("The window did not close; messages: " & String.Join(" | ", answerer.Texts))
         End If
         If failure IsNot Nothing Then Throw New Exception("UI thread failed", failure)
