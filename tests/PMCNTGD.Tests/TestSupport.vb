@@ -81,7 +81,8 @@ End Class
 
 ''' <summary>
 ''' The Drive stand-in on a free local port, serving a new temporary folder, with the program
-''' pointed at it through its Cloud setting. Signed in unless asked not to be.
+''' pointed at it through its Cloud setting. Signed in unless asked not to be. The user's own
+''' Cloud settings and stored sign-in come back on Dispose.
 ''' </summary>
 Public NotInheritable Class DriveStandIn
     Implements IDisposable
@@ -90,8 +91,21 @@ Public NotInheritable Class DriveStandIn
     Public Const NAME As String = "山田 太郎"
     Public ReadOnly Folder As String = NewTempFolder()
     Public ReadOnly Server As New DriveServer(Folder, EMAIL, NAME)
+    Private ReadOnly restores As New List(Of Action)
 
     Public Sub New(Optional ByVal signedIn As Boolean = True)
+        For Each key As String In {KEY_CLOUD_DRIVEBASEURI, KEY_CLOUD_DLSUCCESS, KEY_CLOUD_USERINFO_E, KEY_CLOUD_USERINFO_N}
+            restores.Add(KeepSetting(SECTION_CLOUD_MAIN, key))
+        Next
+        Dim store As New FileDataStore(TOKEN_STORE_FOLDER)
+        Dim token As TokenResponse = store.GetAsync(Of TokenResponse)(DEFAULT_USER).Result
+        restores.Add(Sub()
+                         If token Is Nothing Then
+                             store.DeleteAsync(Of TokenResponse)(DEFAULT_USER).Wait()
+                         Else
+                             store.StoreAsync(DEFAULT_USER, token).Wait()
+                         End If
+                     End Sub)
         ' Each run of the program starts without a Drive client.
         service = Nothing
         resultOAuth2 = 0
@@ -103,7 +117,7 @@ Public NotInheritable Class DriveStandIn
         If signedIn Then
             Server.SignIn(TOKEN_STORE_FOLDER, DEFAULT_USER)
         Else
-            Call New FileDataStore(TOKEN_STORE_FOLDER).DeleteAsync(Of TokenResponse)(DEFAULT_USER).Wait()
+            store.DeleteAsync(Of TokenResponse)(DEFAULT_USER).Wait()
         End If
         SetRegValue(SECTION_CLOUD_MAIN, KEY_CLOUD_DRIVEBASEURI, Server.BaseUri)
     End Sub
@@ -119,18 +133,20 @@ Public NotInheritable Class DriveStandIn
         Server.Stop()
         service = Nothing
         Directory.Delete(Folder, True)
+        restores.ForEach(Sub(restore) restore())
     End Sub
 End Class
 
 ''' <summary>
 ''' A local project folder, made the current project through Recent\File1 as the larger
-''' program records it (a Windows path).
+''' program records it (a Windows path). The user's own Recent\File1 comes back on Dispose.
 ''' </summary>
 Public NotInheritable Class ProjectFolder
     Implements IDisposable
 
     Private ReadOnly parent As String = NewTempFolder()
     Public ReadOnly Folder As String
+    Private ReadOnly restore As Action = KeepSetting(SECTION_RECENT, KEYHEADER_RECENTFILE & "1")
 
     Public Sub New(ByVal title As String)
         Folder = Path.Combine(parent, title)
@@ -140,10 +156,27 @@ Public NotInheritable Class ProjectFolder
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Directory.Delete(parent, True)
+        restore()
     End Sub
 End Class
 
 Public Module Files
+    ''' <summary>
+    ''' Reads one of the program's settings now; the returned action puts it back as it was.
+    ''' </summary>
+    Public Function KeepSetting(ByVal section As String, ByVal name As String) As Action
+        Dim keyPath As String = DEFAULT_KEYNAME & REG_CATEGORY & "\" & section
+        Dim value As Object = GetKeyValue(EnumRegKeyHandle.HKEY_CURRENT_USER, keyPath, name)
+        Return Sub()
+                   If value Is Nothing Then
+                       DelKeyValue(EnumRegKeyHandle.HKEY_CURRENT_USER, keyPath, name)
+                   Else
+                       SetKeyValue(EnumRegKeyHandle.HKEY_CURRENT_USER, keyPath, name, value,
+                                   If(TypeOf value Is Byte(), Microsoft.Win32.RegistryValueKind.Binary, Microsoft.Win32.RegistryValueKind.String))
+                   End If
+               End Sub
+    End Function
+
     Public Function NewTempFolder() As String
         Dim folder As String = Path.Combine(Path.GetTempPath(), "pmcntgd-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
