@@ -165,14 +165,12 @@ Public Module Files
     ''' Reads one of the program's settings now; the returned action puts it back as it was.
     ''' </summary>
     Public Function KeepSetting(ByVal section As String, ByVal name As String) As Action
-        Dim keyPath As String = DEFAULT_KEYNAME & REG_CATEGORY & "\" & section
-        Dim value As Object = GetKeyValue(EnumRegKeyHandle.HKEY_CURRENT_USER, keyPath, name)
+        Dim value As Object = GetKeyValue(section, name, DirectCast(Nothing, Object))
         Return Sub()
                    If value Is Nothing Then
-                       DelKeyValue(EnumRegKeyHandle.HKEY_CURRENT_USER, keyPath, name)
+                       DelKeyValue(section, name)
                    Else
-                       SetKeyValue(EnumRegKeyHandle.HKEY_CURRENT_USER, keyPath, name, value,
-                                   If(TypeOf value Is Byte(), Microsoft.Win32.RegistryValueKind.Binary, Microsoft.Win32.RegistryValueKind.String))
+                       SetKeyValue(section, name, value, If(TypeOf value Is Byte(), Microsoft.Win32.RegistryValueKind.Binary, Microsoft.Win32.RegistryValueKind.String))
                    End If
                End Sub
     End Function
