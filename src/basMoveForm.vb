@@ -84,11 +84,11 @@ Module basMoveForm
                 If h > ScreenHeight Then
                     h = ScreenHeight
                 End If
-                If l > ScreenWidth - w Then
-                    l = ScreenWidth - w
+                If l > ScreenWidth - If(w > 0, w, Target.Width) Then
+                    l = ScreenWidth - If(w > 0, w, Target.Width)
                 End If
-                If t > ScreenHeight - h Then
-                    t = ScreenHeight - h
+                If t > ScreenHeight - If(h > 0, h, Target.Height) Then
+                    t = ScreenHeight - If(h > 0, h, Target.Height)
                 End If
                 If l < 0 Then
                     l = 0
@@ -105,7 +105,7 @@ Module basMoveForm
                 ElseIf t > 0 Then
                     Target.SetDesktopBounds(CInt(l), CInt(t), Target.Width, Target.Height)
                 Else
-                    Target.SetDesktopBounds(CInt(l), Target.Height, Target.Width, Target.Height)
+                    Target.SetDesktopBounds(CInt(l), CInt(t), Target.Width, Target.Height)
                 End If
             End If
         End If
