@@ -279,6 +279,9 @@ Module basRegCtrl2
             DelKeyValue = False
         Catch ex As Exception
             DelKeyValue = False
+        Finally
+            ' A failed delete skips the Close above.
+            If Not key Is Nothing Then key.Close()
         End Try
     End Function
 
@@ -345,12 +348,11 @@ Module basRegCtrl2
                 key = Registry.PerformanceData.OpenSubKey(KeyPath)
         End Select
         If Not key Is Nothing Then
-            ' The match is by prefix, not whole name: "Cache" is reported found when only "Cache2"
-            ' exists. StartsWith here is case-sensitive and uses the current culture.
+            ' The whole name must match, ignoring case as registry key names do.
             If SubKeyName.Length > 0 Then
                 Dim vSubKeyNames As String() = key.GetSubKeyNames()
                 For Each vSubKeyName As String In vSubKeyNames
-                    If vSubKeyName.StartsWith(SubKeyName) Then
+                    If String.Compare(vSubKeyName, SubKeyName, StringComparison.OrdinalIgnoreCase) = 0 Then
                         breturn = True
                         Exit For
                     End If
@@ -527,7 +529,8 @@ Module basRegCtrl2
         ' something convertible to a 32-bit integer.
         key.SetValue(ValueName, Value, ValueType)
         key.Close()
-        iResult = 1
+        ' Resume Next carries on past a failed write, so only an error-free run counts.
+        If Err.Number = 0 Then iResult = 1
         SetKeyValue = iResult
         On Error GoTo 0
     End Function
