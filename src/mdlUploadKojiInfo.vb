@@ -36,11 +36,13 @@ Module mdlUploadKojiInfo
 
                 'アップロード処理
                 Dim request = service.Files.Create(Uploadfile, fs, MimeType)
-                request.Upload()
+                ' A failed upload is reported in the returned status, not raised.
+                Dim progress = request.Upload()
                 fs.Close()
-                Return True
+                Return progress.Status = Google.Apis.Upload.UploadStatus.Completed
             Catch ex As Exception
                 Uploadfile = Nothing
+                If Not IsNothing(fs) Then fs.Close()
                 fs = Nothing
             End Try
         End If
@@ -77,11 +79,13 @@ Module mdlUploadKojiInfo
 
                 'アップロード処理
                 Dim request = service.Files.Update(Uploadfile, id, fs, MimeType)
-                request.Upload()
+                ' A failed upload is reported in the returned status, not raised.
+                Dim progress = request.Upload()
                 fs.Close()
-                Return True
+                Return progress.Status = Google.Apis.Upload.UploadStatus.Completed
             Catch ex As Exception
                 Uploadfile = Nothing
+                If Not IsNothing(fs) Then fs.Close()
                 fs = Nothing
             End Try
         End If

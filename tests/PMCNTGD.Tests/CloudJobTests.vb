@@ -39,6 +39,23 @@ Public Class CloudJobTests
     End Sub
 
     <Fact>
+    Public Sub Upload_ThatDriveCannotStore_SaysItFailed()
+        Using drive As New DriveStandIn(), local As New ProjectFolder(PROJECT)
+            WriteText(Path.Combine(local.Folder, "CLOUD", "files"), "Kinfodata.csv", "new")
+            Dim onDrive As String = drive.PathOf("工事データ/" & PROJECT & "/CLOUD/files/Kinfodata.csv")
+            WriteText(Path.GetDirectoryName(onDrive), "Kinfodata.csv", "old")
+
+            ' Held open without sharing, the Drive copy cannot be rewritten: Drive answers an error.
+            Dim texts As List(Of String)
+            Using New FileStream(onDrive, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                texts = RunMain("/ul")
+            End Using
+
+            Assert.Equal({"「Googleドライブ」にファイルが正しくアップロードできませんでした。"}, texts)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Upload_WithoutKinfodata_SaysSoAndSendsNothing()
         Using drive As New DriveStandIn(), local As New ProjectFolder(PROJECT)
             WriteText(Path.Combine(local.Folder, "CLOUD", "files"), "Minfodata.csv", "m")
