@@ -31,6 +31,7 @@ Public Class frmImportPhoto_GD
                               MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Me.Hide()
                 Me.Close()
+                GoTo ExitLoad
             End If
         End If
 
@@ -152,10 +153,10 @@ Public Class frmImportPhoto_GD
                     If bMeasured Then
                         '残り時間計算
                         Dim elapsed As System.TimeSpan = sw.Elapsed
-                        ' Projects elapsed time over the total and subtracts what has passed.
-                        ' Example: 10 files, i = 4, 2 minutes elapsed gives 2 × 10 / 5 − 2 = 2
-                        ' minutes.
-                        Dim rest As System.TimeSpan = New System.TimeSpan(CLng(elapsed.Ticks * (files.Count / (i + 1)))) - elapsed
+                        ' Projects the time of the i finished files over the total and subtracts
+                        ' what has passed. Example: 10 files, i = 4, 2 minutes elapsed gives
+                        ' 2 × 10 / 4 − 2 = 3 minutes.
+                        Dim rest As System.TimeSpan = New System.TimeSpan(CLng(elapsed.Ticks * (files.Count / i))) - elapsed
                         ' The "hh" format shows only the hours within a day, so whole days are not
                         ' shown.
                         Dim split_value As String() = Split(rest.ToString("hh\:mm\:ss"), ":")
@@ -203,10 +204,16 @@ Public Class frmImportPhoto_GD
                     fID = file.Id
 
                     stream = New System.IO.FileStream(ct_outfile, System.IO.FileMode.Create, System.IO.FileAccess.Write)
-                    request.Download(stream)
+                    Dim progress As Google.Apis.Download.IDownloadProgress = request.DownloadWithStatus(stream)
                     ' The file is closed before the Drive move, so a local copy exists before the
                     ' source leaves CLOUD.
                     stream.Close()
+                    ' A failed download is reported in its status, not raised. The incomplete copy
+                    ' is removed and the source stays in CLOUD.
+                    If progress.Status <> Google.Apis.Download.DownloadStatus.Completed Then
+                        System.IO.File.Delete(ct_outfile)
+                        Throw New System.IO.IOException("ファイルが正しくダウンロードできませんでした。", progress.Exception)
+                    End If
 
                     If IsNothing(file.Parents) = False Then
                         Dim fparent As String = String.Join(",", file.Parents)
@@ -259,6 +266,7 @@ Public Class frmImportPhoto_GD
                     End If
                     sw.Stop()
                 Catch ex As Exception
+                    If IsNothing(stream) = False Then stream.Close()
                     ' Any failure ends the whole import. Files already processed stay moved to the
                     ' backup folder.
                     MessageBox.Show(Me, "ファイルが正しくダウンロードできませんでした。", dlgTitle,

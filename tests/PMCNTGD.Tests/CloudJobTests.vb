@@ -90,6 +90,26 @@ Public Class CloudJobTests
     End Sub
 
     <Fact>
+    Public Sub Download_ThatFails_KeepsThePhotoOnDriveAndNoPartialCopy()
+        Using drive As New DriveStandIn(), local As New ProjectFolder(PROJECT)
+            Dim cloud As String = drive.PathOf("工事データ/" & PROJECT & "/CLOUD")
+            WriteText(cloud, "p1.jpg", "drive p1")
+            SetRegValue(SECTION_CLOUD_MAIN, KEY_CLOUD_DLSUCCESS, "1")
+
+            ' Held open without sharing, the photo cannot be read: Drive answers an error.
+            Dim texts As List(Of String)
+            Using New FileStream(Path.Combine(cloud, "p1.jpg"), FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                texts = RunMain("/dl")
+            End Using
+
+            Assert.Equal({"ファイルが正しくダウンロードできませんでした。"}, texts)
+            Assert.Equal({"files/"}, Listing(Path.Combine(local.Folder, "CLOUD")))
+            Assert.Equal({"downloaded/", "p1.jpg"}, Listing(cloud))
+            Assert.Equal("0", GetRegValue(SECTION_CLOUD_MAIN, KEY_CLOUD_DLSUCCESS, ""))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Download_WithoutTheProjectOnDrive_SaysSoAndRecordsFailure()
         Using drive As New DriveStandIn(), local As New ProjectFolder(PROJECT)
             Directory.CreateDirectory(drive.PathOf("工事データ/OtherKoji/CLOUD"))
