@@ -34,6 +34,7 @@ Public Class frmUploadFIGfiles
                 Call MsgBox("クラウド連携を行うために必要な処理が行えませんでした。", vbExclamation + vbOKOnly, "エラー")
                 Me.Hide()
                 Me.Close()
+                Exit Sub
             End If
         End If
         '認証処理が完了してから画面を表示する
@@ -45,8 +46,8 @@ Public Class frmUploadFIGfiles
         If Not IsNothing(service) Then
             service = Nothing
         End If
-        ' -1 means sign-in is still pending. The cancel paths set 0 before calling Close, so this
-        ' message is skipped there.
+        ' -1 means sign-in is still pending, and Closing then keeps the window. The cancel paths
+        ' set 0 before calling Close, so this message is skipped there.
         If resultOAuth2 = -1 Then
             Call MsgBox("認証処理が完了していません。" & vbCrLf & "認証処理を完了してから閉じてください。", vbInformation, "クラウド連携")
             Exit Sub
@@ -57,6 +58,12 @@ Public Class frmUploadFIGfiles
     End Sub
 
     Private Sub frmUploadFIGfiles_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        ' The window stays while sign-in is pending, as the message asks.
+        If resultOAuth2 = -1 Then
+            Call MsgBox("認証処理が完了していません。" & vbCrLf & "認証処理を完了してから閉じてください。", vbInformation, "クラウド連携")
+            e.Cancel = True
+            Exit Sub
+        End If
         If Not IsNothing(service) Then
             service = Nothing
         End If
@@ -67,9 +74,9 @@ Public Class frmUploadFIGfiles
     Private Sub DoUploadFigFile()
         Dim pic() As String = Nothing
         Try
-            ' Only PNG files directly in this folder are taken. An empty folder or a read error
-            ' shows a message and closes without uploading.
-            pic = System.IO.Directory.GetFiles("C:\Users\user\Desktop\imagechange", "*.png")
+            ' Only PNG files directly in the user's Desktop\imagechange folder are taken. An empty
+            ' folder or a read error shows a message and closes without uploading.
+            pic = System.IO.Directory.GetFiles(System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), "imagechange"), "*.png")
             If pic.Length <= 0 Then
                 Call MsgBox("Googleドライブにアップロードするファイルがありません。", vbExclamation + vbOKOnly, "エラー")
                 GoTo CLOSEFORM_LABEL
@@ -91,8 +98,8 @@ Public Class frmUploadFIGfiles
         '選択中の工事台帳
         buff = GetFileTitle(GetFilePath(CStr(GetRegValue("Recent", "File1", ""))))
 
-        '工事台帳がGoogleドライブに保存されている場合はここを通る
-        If Not IsNothing(FolderList) AndAlso FolderList.Count > 0 Then
+        'Googleドライブのフォルダ一覧が取得できた場合はここを通る
+        If Not IsNothing(FolderList) Then
             TodofukenFolderID = SeachFile(FolderList, "工事データ", "")
             '必要なフォルダがない場合は作る
             If TodofukenFolderID.Length = 0 Then
@@ -211,6 +218,7 @@ CLOSEFORM_LABEL:
                         resultOAuth2 = 0
                         Me.Hide()
                         Me.Close()
+                        Exit Sub
                     End If
                     ' Reset so the prompt comes back every 10 ticks while the user keeps choosing
                     ' OK.

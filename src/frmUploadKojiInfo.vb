@@ -34,6 +34,7 @@ Public Class frmUploadKojiInfo
             If rtn > 0 Then
                 MessageBox.Show(Me, "クラウド連携を行うために必要な処理が行えませんでした。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Me.Close()
+                Exit Sub
             Else
             End If
 

@@ -124,31 +124,19 @@ Public Class CloudJobTests
 
     <Fact>
     Public Sub PictureUpload_SendsThePngFilesOfItsFolder()
-        Dim workFolder As String = NewTempFolder()
-        Dim previous As String = Environment.CurrentDirectory
-        Using drive As New DriveStandIn(), local As New ProjectFolder(PROJECT)
-            Try
-                ' Under Mono the fixed Windows folder is one name in the current folder for
-                ' listing, and nested folders for opening: both lead to the same files.
-                Shell("cd '" & workFolder & "' && mkdir 'C:\Users\user\Desktop\imagechange' && mkdir -p C:/Users/user/Desktop && " &
-                      "ln -s ""$PWD/C:\Users\user\Desktop\imagechange"" C:/Users/user/Desktop/imagechange")
-                Dim pictures As String = Path.Combine(workFolder, "C:/Users/user/Desktop/imagechange")
-                WriteText(pictures, "a.png", "png a")
-                WriteText(pictures, "b.png", "png b")
-                WriteText(pictures, "note.txt", "not a picture")
-                Directory.CreateDirectory(drive.PathOf("工事データ"))
-                Environment.CurrentDirectory = workFolder
+        Using drive As New DriveStandIn(), local As New ProjectFolder(PROJECT), desktop As New DesktopFolder()
+            Dim pictures As String = Path.Combine(desktop.Folder, "imagechange")
+            WriteText(pictures, "a.png", "png a")
+            WriteText(pictures, "b.png", "png b")
+            WriteText(pictures, "note.txt", "not a picture")
+            Directory.CreateDirectory(drive.PathOf("工事データ"))
 
-                Dim texts As List(Of String) = RunUi(Sub(a) Call New frmUploadFIGfiles().ShowDialog())
+            Dim texts As List(Of String) = RunUi(Sub(a) Call New frmUploadFIGfiles().ShowDialog())
 
-                Assert.Empty(texts)
-                Dim uploaded As String = drive.PathOf("工事データ/" & PROJECT & "/CLOUD/files")
-                Assert.Equal({"a.png", "b.png"}, Listing(uploaded))
-                Assert.Equal("png b", File.ReadAllText(Path.Combine(uploaded, "b.png")))
-            Finally
-                Environment.CurrentDirectory = previous
-                Shell("rm -rf '" & workFolder & "'")
-            End Try
+            Assert.Empty(texts)
+            Dim uploaded As String = drive.PathOf("工事データ/" & PROJECT & "/CLOUD/files")
+            Assert.Equal({"a.png", "b.png"}, Listing(uploaded))
+            Assert.Equal("png b", File.ReadAllText(Path.Combine(uploaded, "b.png")))
         End Using
     End Sub
 

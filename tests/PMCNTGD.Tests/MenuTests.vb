@@ -21,7 +21,7 @@ Public Class MenuTests
 
     <Fact>
     Public Sub Menu_OpensTheFormOfEachButton()
-        Using drive As New DriveStandIn(), local As New ProjectFolder(PROJECT)
+        Using drive As New DriveStandIn(), local As New ProjectFolder(PROJECT), desktop As New DesktopFolder()
             WriteText(Path.Combine(local.Folder, "CLOUD", "files"), "Kinfodata.csv", "k")
             WriteText(drive.PathOf("工事データ/" & PROJECT & "/CLOUD"), "p1.jpg", "drive p1")
             Dim signInShown As Boolean = False

@@ -160,6 +160,26 @@ Public NotInheritable Class ProjectFolder
     End Sub
 End Class
 
+''' <summary>
+''' A new, empty temporary folder made the user's Desktop folder (Mono reads XDG_DESKTOP_DIR);
+''' the user's own comes back on Dispose.
+''' </summary>
+Public NotInheritable Class DesktopFolder
+    Implements IDisposable
+
+    Public ReadOnly Folder As String = NewTempFolder()
+    Private ReadOnly previous As String = Environment.GetEnvironmentVariable("XDG_DESKTOP_DIR")
+
+    Public Sub New()
+        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", Folder)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", previous)
+        Directory.Delete(Folder, True)
+    End Sub
+End Class
+
 Public Module Files
     ''' <summary>
     ''' Reads one of the program's settings now; the returned action puts it back as it was.
