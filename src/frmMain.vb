@@ -19,6 +19,7 @@ Public Class frmMain
 
         frmOAuth = New frmAuthentication
         frmOAuth.ShowDialog()
+        frmOAuth.Dispose()
 
     End Sub
 
@@ -26,6 +27,7 @@ Public Class frmMain
 
         frmup = New frmUploadKojiInfo
         frmup.ShowDialog()
+        frmup.Dispose()
 
     End Sub
 
@@ -35,6 +37,7 @@ Public Class frmMain
         ' ShowDialog returns once that import has finished.
         frmimp = New frmImportPhoto_GD
         frmimp.ShowDialog()
+        frmimp.Dispose()
 
     End Sub
 
@@ -42,6 +45,7 @@ Public Class frmMain
 
         frmimpauto = New frmImportPhoto_GD_auto
         frmimpauto.ShowDialog()
+        frmimpauto.Dispose()
 
     End Sub
 
@@ -49,6 +53,7 @@ Public Class frmMain
 
         frmupfig = New frmUploadFIGfiles
         frmupfig.ShowDialog()
+        frmupfig.Dispose()
 
     End Sub
 
@@ -56,6 +61,7 @@ Public Class frmMain
 
         frmproc = New frmGetAllProcess
         frmproc.ShowDialog()
+        frmproc.Dispose()
 
     End Sub
 

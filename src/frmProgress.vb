@@ -15,7 +15,7 @@ Public Class frmProgress
 
     Public Property MessageTitle() As String
         Get
-            MessageTitle = CStr(mblnCancel)
+            MessageTitle = lblMessage.Text
         End Get
         Set(ByVal value As String)
             lblMessage.Text = value
@@ -24,7 +24,7 @@ Public Class frmProgress
 
     Public Property MessageTotal() As String
         Get
-            MessageTotal = CStr(mblnCancel)
+            MessageTotal = lblDownloadNow.Text
         End Get
         Set(ByVal value As String)
             lblDownloadNow.Text = value
@@ -33,7 +33,7 @@ Public Class frmProgress
 
     Public Property MessageRemin() As String
         Get
-            MessageRemin = CStr(mblnCancel)
+            MessageRemin = lblRemain.Text
         End Get
         Set(ByVal value As String)
             lblRemain.Text = value
