@@ -442,11 +442,11 @@ Module basRegCtrl2
         If Not key Is Nothing Then
             ' An empty ValueName skips the search, so only the key's existence is tested.
             If ValueName.Length > 0 Then
-                Dim vValuleNames As String() = key.GetValueNames()
-                For Each vValuleName As String In vValuleNames
+                Dim vValueNames As String() = key.GetValueNames()
+                For Each vValueName As String In vValueNames
                     ' This is an exact ordinal comparison including case, so "Width" does not find
                     ' "width".
-                    If String.Equals(vValuleName, ValueName) Then
+                    If String.Equals(vValueName, ValueName) Then
                         breturn = True
                         Exit For
                     End If

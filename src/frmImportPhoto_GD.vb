@@ -11,10 +11,10 @@ Public Class frmImportPhoto_GD
     Private fileID As String()
     Private kojiFolderId As String = ""
     Private cloudFolderId As String = ""
-    Private bakupFolderId As String = ""
+    Private backupFolderId As String = ""
     Private dlgTitle As String = "クラウドから取り込み"
     Private defBrowser As String = ""
-    Private cnttmer As Integer = 100
+    Private cntTimer As Integer = 100
 #End Region
 
 #Region "フォーム関連イベントプロシージャ"
@@ -51,14 +51,14 @@ Public Class frmImportPhoto_GD
             If driveFolders.Count > 0 Then
                 ' Each search is limited to the folder found one step earlier. An empty ID from a
                 ' miss passes down the chain and is rejected before any download.
-                folderId = SeachFile(driveFolders, "工事データ", "")
-                kojiFolderId = SeachFile(driveFolders, folderName, folderId)
-                cloudFolderId = SeachFile(driveFolders, "CLOUD", kojiFolderId)
+                folderId = SearchFile(driveFolders, "工事データ", "")
+                kojiFolderId = SearchFile(driveFolders, folderName, folderId)
+                cloudFolderId = SearchFile(driveFolders, "CLOUD", kojiFolderId)
                 Try
                     If cloudFolderId.Length > 0 Then
                         ' The backup folder "downloaded" is created under CLOUD when it is absent.
-                        bakupFolderId = SeachFile(driveFolders, "downloaded", cloudFolderId)
-                        If bakupFolderId.Length = 0 Then
+                        backupFolderId = SearchFile(driveFolders, "downloaded", cloudFolderId)
+                        If backupFolderId.Length = 0 Then
                             fList = CreateFolder("downloaded", cloudFolderId, "")
                             If IsNothing(fList) = True Then
                                 '失敗した場合はそのまま終了
@@ -66,7 +66,7 @@ Public Class frmImportPhoto_GD
                                 MessageBoxButtons.OK, MessageBoxIcon.Warning)
                                 GoTo ExitLoad
                             Else
-                                bakupFolderId = fList.Id
+                                backupFolderId = fList.Id
                             End If
                         End If
                     End If
@@ -83,7 +83,7 @@ Public Class frmImportPhoto_GD
 
         ' All four IDs are required. Jumping to ExitLoad here records 0, because bDlflag is still
         ' False.
-        If (folderId.Length = 0 OrElse kojiFolderId.Length = 0) OrElse (cloudFolderId.Length = 0 OrElse bakupFolderId.Length = 0) Then
+        If (folderId.Length = 0 OrElse kojiFolderId.Length = 0) OrElse (cloudFolderId.Length = 0 OrElse backupFolderId.Length = 0) Then
             '該当フォルダが取得できない場合
             MessageBox.Show(Me, "「Googleドライブ」に連携する工事データが見つかりませんでした。", "エラー",
             MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -162,14 +162,14 @@ Public Class frmImportPhoto_GD
                         Dim split_value As String() = Split(rest.ToString("hh\:mm\:ss"), ":")
 
                         If split_value(0) = "00" And split_value(1) = "00" Then
-                            mProgress.MessageRemin = "残り1分未満..."
+                            mProgress.MessageRemain = "残り1分未満..."
                         ElseIf split_value(0) = "00" Then
-                            mProgress.MessageRemin = "残り" & split_value(1) & "分..."
+                            mProgress.MessageRemain = "残り" & split_value(1) & "分..."
                         Else
-                            mProgress.MessageRemin = "残り" & split_value(0) & "時間" & split_value(1) & "分..."
+                            mProgress.MessageRemain = "残り" & split_value(0) & "時間" & split_value(1) & "分..."
                         End If
                     Else
-                        mProgress.MessageRemin = "ダウンロード開始"
+                        mProgress.MessageRemain = "ダウンロード開始"
                     End If
                     sw.Start()
                     Application.DoEvents()
@@ -217,14 +217,14 @@ Public Class frmImportPhoto_GD
 
                     If IsNothing(file.Parents) = False Then
                         Dim fparent As String = String.Join(",", file.Parents)
-                        file.Parents.Add(bakupFolderId)
+                        file.Parents.Add(backupFolderId)
 
                         Dim fileMetadata As New Google.Apis.Drive.v3.Data.File
 
                         ' Empty metadata means only the parents change.
                         Dim updateRequest As Google.Apis.Drive.v3.FilesResource.UpdateRequest = service.Files.Update(fileMetadata, fID)
                         updateRequest.Fields = "id, parents"
-                        updateRequest.AddParents = bakupFolderId
+                        updateRequest.AddParents = backupFolderId
                         ' Every current parent is removed, so the file ends up in the backup
                         ' folder only.
                         updateRequest.RemoveParents = fparent

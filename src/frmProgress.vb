@@ -31,9 +31,9 @@ Public Class frmProgress
         End Set
     End Property
 
-    Public Property MessageRemin() As String
+    Public Property MessageRemain() As String
         Get
-            MessageRemin = lblRemain.Text
+            MessageRemain = lblRemain.Text
         End Get
         Set(ByVal value As String)
             lblRemain.Text = value

@@ -23,12 +23,12 @@ Partial Class frmUploadFIGfiles
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Me.tmrOAuth2Chkck = New System.Windows.Forms.Timer(Me.components)
+        Me.tmrOAuth2Check = New System.Windows.Forms.Timer(Me.components)
         Me.SuspendLayout()
         '
-        'tmrOAuth2Chkck
+        'tmrOAuth2Check
         '
-        Me.tmrOAuth2Chkck.Interval = 3000
+        Me.tmrOAuth2Check.Interval = 3000
         '
         'frmUploadFIGfiles
         '
@@ -42,5 +42,5 @@ Partial Class frmUploadFIGfiles
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents tmrOAuth2Chkck As Timer
+    Friend WithEvents tmrOAuth2Check As Timer
 End Class

@@ -10,7 +10,7 @@ Public Class frmUploadFIGfiles
     ''' Counts timer ticks while sign-in is pending. At 3000 ms per tick, 10 ticks is about 30
     ''' seconds before the prompt appears.
     ''' </summary>
-    Private cnttmer As Integer = 0
+    Private cntTimer As Integer = 0
 
     Private Sub frmUploadFIGfiles_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim intRet As Integer = 0
@@ -38,7 +38,7 @@ Public Class frmUploadFIGfiles
             End If
         End If
         '認証処理が完了してから画面を表示する
-        tmrOAuth2Chkck.Enabled = True
+        tmrOAuth2Check.Enabled = True
 
     End Sub
 
@@ -100,7 +100,7 @@ Public Class frmUploadFIGfiles
 
         'Googleドライブのフォルダ一覧が取得できた場合はここを通る
         If Not IsNothing(FolderList) Then
-            TodofukenFolderID = SeachFile(FolderList, "工事データ", "")
+            TodofukenFolderID = SearchFile(FolderList, "工事データ", "")
             '必要なフォルダがない場合は作る
             If TodofukenFolderID.Length = 0 Then
                 'アップルードするファイルを保存するためのフォルダーを作成する
@@ -113,7 +113,7 @@ Public Class frmUploadFIGfiles
             End If
 
             '必要なフォルダがない場合は作る
-            CityFolderID = SeachFile(FolderList, buff, TodofukenFolderID)
+            CityFolderID = SearchFile(FolderList, buff, TodofukenFolderID)
             If CityFolderID.Length = 0 Then
                 'アップルードするファイルを保存するためのフォルダーを作成する
                 objFolder = CreateFolder(buff, TodofukenFolderID, "")
@@ -125,7 +125,7 @@ Public Class frmUploadFIGfiles
             End If
 
             '必要なフォルダがない場合は作る
-            KojiFolderID = SeachFile(FolderList, "CLOUD", CityFolderID)
+            KojiFolderID = SearchFile(FolderList, "CLOUD", CityFolderID)
             If KojiFolderID.Length = 0 Then
                 'アップルードするファイルを保存するためのフォルダーを作成する
                 objFolder = CreateFolder("CLOUD", CityFolderID, "")
@@ -137,7 +137,7 @@ Public Class frmUploadFIGfiles
             End If
 
             '必要なフォルダがない場合は作る
-            UploadFolderID = SeachFile(FolderList, "files", KojiFolderID)
+            UploadFolderID = SearchFile(FolderList, "files", KojiFolderID)
             If UploadFolderID.Length = 0 Then
                 'アップルードするファイルを保存するためのフォルダーを作成する
                 objFolder = CreateFolder("files", KojiFolderID, "")
@@ -165,13 +165,13 @@ CLOSEFORM_LABEL:
         Me.Close()
     End Sub
 
-    Private Sub tmrOAuth2Chkck_Tick(sender As Object, e As EventArgs) Handles tmrOAuth2Chkck.Tick
+    Private Sub tmrOAuth2Check_Tick(sender As Object, e As EventArgs) Handles tmrOAuth2Check.Tick
         Dim lngRet As Long
 
         ' The timer is stopped during the tick so that modal dialogs and the upload cannot trigger
         ' another tick. Only the pending path turns it back on.
-        tmrOAuth2Chkck.Enabled = False
-        cnttmer += 1
+        tmrOAuth2Check.Enabled = False
+        cntTimer += 1
 
         '(1)戻り値が1であればcloseまで処理を進める
         If resultOAuth2 > 0 Then
@@ -200,7 +200,7 @@ CLOSEFORM_LABEL:
 
             Else
                 '確認用ダイアログの表示
-                If cnttmer = 10 Then
+                If cntTimer = 10 Then
                     Dim strWork As String = ""
                     strWork = "一定期間が経過しましたが応答がありませんでした。" & vbCrLf &
                     "現在認証中の方・認証作業が終了した方は「OK」を押して下さい。この作業を中断する方は「キャンセル」を押して作業を終了してください。"
@@ -222,10 +222,10 @@ CLOSEFORM_LABEL:
                     End If
                     ' Reset so the prompt comes back every 10 ticks while the user keeps choosing
                     ' OK.
-                    cnttmer = 0
+                    cntTimer = 0
                 End If
             End If
-            tmrOAuth2Chkck.Enabled = True
+            tmrOAuth2Check.Enabled = True
         Else
             '(2)エラーであればcloseまで処理を進める
             Me.Hide()

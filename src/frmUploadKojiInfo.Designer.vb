@@ -21,18 +21,18 @@ Partial Class frmUploadKojiInfo
 	End Sub
 	'Required by the Windows Form Designer
 	Private components As System.ComponentModel.IContainer
-    Friend WithEvents tmrOAuth2Chkck As System.Windows.Forms.Timer
+    Friend WithEvents tmrOAuth2Check As System.Windows.Forms.Timer
 	'NOTE: The following procedure is required by the Windows Form Designer
 	'It can be modified using the Windows Form Designer.
 	'Do not modify it using the code editor.
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Me.tmrOAuth2Chkck = New System.Windows.Forms.Timer(Me.components)
+        Me.tmrOAuth2Check = New System.Windows.Forms.Timer(Me.components)
         Me.SuspendLayout()
         '
-        'tmrOAuth2Chkck
+        'tmrOAuth2Check
         '
-        Me.tmrOAuth2Chkck.Interval = 3000
+        Me.tmrOAuth2Check.Interval = 3000
         '
         'frmUploadKojiInfo
         '

@@ -15,7 +15,7 @@ Public Class frmUploadKojiInfo
 
 
     Dim defBrowser As String = ""
-    Dim cnttmer As Integer = 0
+    Dim cntTimer As Integer = 0
     Private Sub frmUploadKojiInfo_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Dim rtn As Integer = 0
@@ -41,7 +41,7 @@ Public Class frmUploadKojiInfo
         End If
 
         ' The first tick comes 3000 ms after Load.
-        tmrOAuth2Chkck.Enabled = True
+        tmrOAuth2Check.Enabled = True
 
     End Sub
 
@@ -148,7 +148,7 @@ Public Class frmUploadKojiInfo
 
                 ' Tree on Drive: 工事データ at the root, with the project title folder and 黒板レイアウト
                 ' under it. Project\CLOUD\files holds the data files.
-                sKojiInfoFolder = SeachFile(sFiles, "工事データ", "")
+                sKojiInfoFolder = SearchFile(sFiles, "工事データ", "")
 
                 If sKojiInfoFolder.Length = 0 Then
                     sFile = CreateFolder("工事データ", "", "")
@@ -160,7 +160,7 @@ Public Class frmUploadKojiInfo
                     End If
                 End If
 
-                sNewFolder = SeachFile(sFiles, sTitle, sKojiInfoFolder)
+                sNewFolder = SearchFile(sFiles, sTitle, sKojiInfoFolder)
                 If sNewFolder.Length = 0 Then
                     sFile = CreateFolder(sTitle, sKojiInfoFolder, "")
                     If IsNothing(sFile) Then
@@ -171,7 +171,7 @@ Public Class frmUploadKojiInfo
                     End If
                 End If
 
-                sFigGrapFolder = SeachFile(sFiles, "黒板レイアウト", sKojiInfoFolder)
+                sFigGrapFolder = SearchFile(sFiles, "黒板レイアウト", sKojiInfoFolder)
 
                 If sFigGrapFolder.Length = 0 Then
                     sFile = CreateFolder("黒板レイアウト", sKojiInfoFolder, "")
@@ -183,7 +183,7 @@ Public Class frmUploadKojiInfo
                     End If
                 End If
 
-                sCLOUDFolder = SeachFile(sFiles, "CLOUD", sNewFolder)
+                sCLOUDFolder = SearchFile(sFiles, "CLOUD", sNewFolder)
 
                 If sCLOUDFolder.Length = 0 Then
                     sFile = CreateFolder("CLOUD", sNewFolder, "")
@@ -195,7 +195,7 @@ Public Class frmUploadKojiInfo
                     End If
                 End If
 
-                sfilesFolder = SeachFile(sFiles, "files", sCLOUDFolder)
+                sfilesFolder = SearchFile(sFiles, "files", sCLOUDFolder)
 
                 If sfilesFolder.Length = 0 Then
                     sFile = CreateFolder("files", sCLOUDFolder, "")
@@ -312,12 +312,12 @@ Public Class frmUploadKojiInfo
 
     End Sub
 
-    Private Sub tmrOAuth2Chkck_Tick(sender As Object, e As EventArgs) Handles tmrOAuth2Chkck.Tick
+    Private Sub tmrOAuth2Check_Tick(sender As Object, e As EventArgs) Handles tmrOAuth2Check.Tick
         ' The timer is off while a tick runs, so message boxes and the upload cannot start another
         ' tick. Every path that keeps waiting turns it back on.
-        tmrOAuth2Chkck.Enabled = False
+        tmrOAuth2Check.Enabled = False
 
-        cnttmer += 1
+        cntTimer += 1
 
         Try
             ' A value above 0 means sign-in finished, and -1 means it is still pending. Any other
@@ -341,14 +341,14 @@ Public Class frmUploadKojiInfo
                             ' E-mail and name are stored under HKCU as code page 932 (Shift_JIS)
                             ' bytes in a binary value. An empty value leaves the existing entry
                             ' unchanged.
-                            Dim wkarrary() As Byte = System.Text.Encoding.GetEncoding(932).GetBytes(aboutRequest.Execute().User.EmailAddress)
-                            Call SetKeyValue(EnumRegKeyHandle.HKEY_CURRENT_USER, "SOFTWARE\BrateTro\PhotoManager\17.0\Cloud", "PMUseE", wkarrary, Microsoft.Win32.RegistryValueKind.Binary)
+                            Dim wkArray() As Byte = System.Text.Encoding.GetEncoding(932).GetBytes(aboutRequest.Execute().User.EmailAddress)
+                            Call SetKeyValue(EnumRegKeyHandle.HKEY_CURRENT_USER, "SOFTWARE\BrateTro\PhotoManager\17.0\Cloud", "PMUseE", wkArray, Microsoft.Win32.RegistryValueKind.Binary)
                         End If
 
                         If aboutRequest.Execute().User.DisplayName.Length > 0 Then
                             Dim istr As Integer = aboutRequest.Execute().User.DisplayName.Length
-                            Dim wkarrary() As Byte = System.Text.Encoding.GetEncoding(932).GetBytes(aboutRequest.Execute().User.DisplayName)
-                            Call SetKeyValue(EnumRegKeyHandle.HKEY_CURRENT_USER, "SOFTWARE\BrateTro\PhotoManager\17.0\Cloud", "PMUseN", wkarrary, Microsoft.Win32.RegistryValueKind.Binary)
+                            Dim wkArray() As Byte = System.Text.Encoding.GetEncoding(932).GetBytes(aboutRequest.Execute().User.DisplayName)
+                            Call SetKeyValue(EnumRegKeyHandle.HKEY_CURRENT_USER, "SOFTWARE\BrateTro\PhotoManager\17.0\Cloud", "PMUseN", wkArray, Microsoft.Win32.RegistryValueKind.Binary)
                         End If
 
                     Catch ex As Exception
@@ -361,7 +361,7 @@ Public Class frmUploadKojiInfo
                 Else
                     ' Sign-in is reported done but the service is not ready yet, so wait for the
                     ' next tick.
-                    tmrOAuth2Chkck.Enabled = True
+                    tmrOAuth2Check.Enabled = True
 
                     Exit Sub
                 End If
@@ -380,12 +380,12 @@ Public Class frmUploadKojiInfo
                         resultOAuth2 = 0
                     End If
                     MessageBox.Show(Me, "認証画面が表示されていない可能性があるため処理を中止します。", "クラウド連携", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    tmrOAuth2Chkck.Enabled = True
+                    tmrOAuth2Check.Enabled = True
                     Exit Sub
                 Else
                     ' 60 ticks at 3000 ms is about 3 minutes of waiting before the user is asked
                     ' whether to go on. Time spent in message boxes is not counted.
-                    If cnttmer = 60 Then
+                    If cntTimer = 60 Then
                         Dim str As String = "一定期間が経過しましたが応答がありませんでした。" & vbCrLf _
                             & "現在認証中の方・認証作業が終了した方は「OK」を押して下さい。" & _
                             "この作業を中断する方は「キャンセル」を押して作業を終了してください。"
@@ -400,9 +400,9 @@ Public Class frmUploadKojiInfo
                             End If
                             resultOAuth2 = 0
                         End If
-                        cnttmer = 0
+                        cntTimer = 0
                     End If
-                    tmrOAuth2Chkck.Enabled = True
+                    tmrOAuth2Check.Enabled = True
                     Exit Sub
                 End If
 

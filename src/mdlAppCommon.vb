@@ -89,7 +89,7 @@ Module mdlAppCommon
     ''' The id of the entry named exactly name whose parents hold parentId (any parent when
     ''' parentId is empty); "" when there is none.
     ''' </summary>
-    Public Function SeachFile(ByVal files() As Data.File, ByVal name As String, ByVal parentId As String) As String
+    Public Function SearchFile(ByVal files() As Data.File, ByVal name As String, ByVal parentId As String) As String
         For Each f As Data.File In files
             If f.Name = name Then
                 If parentId.Length = 0 OrElse (Not IsNothing(f.Parents) AndAlso f.Parents.Contains(parentId)) Then

@@ -51,7 +51,7 @@ Public Class DriveModuleTests
             Dim folders() As Data.File = GetAllFolders("")
             Assert.Equal(123, folders.Length)
             Assert.All(folders, Sub(f) Assert.NotEmpty(f.Parents))
-            Dim f001 As String = SeachFile(folders, "F001", "")
+            Dim f001 As String = SearchFile(folders, "F001", "")
 
             Assert.Equal({"Sub1", "Sub2"}, Names(GetAllFolders(f001)))
             Dim files() As Data.File = GetAllFiles(f001, "mimeType!='" & FOLDER_MIME & "'")
@@ -65,14 +65,14 @@ Public Class DriveModuleTests
         Using drive As New DriveStandIn()
             Directory.CreateDirectory(drive.PathOf("工事データ"))
             CheckServiceCreate()
-            Dim parentId As String = SeachFile(GetAllFolders(""), "工事データ", "")
+            Dim parentId As String = SearchFile(GetAllFolders(""), "工事データ", "")
 
             Dim created As Data.File = CreateFolder("KojiB", parentId, "")
             Dim atRoot As Data.File = CreateFolder("AtRoot", "", "")
 
             Assert.True(Directory.Exists(drive.PathOf("工事データ/KojiB")))
             Assert.True(Directory.Exists(drive.PathOf("AtRoot")))
-            Assert.Equal(created.Id, SeachFile(GetAllFolders(parentId), "KojiB", parentId))
+            Assert.Equal(created.Id, SearchFile(GetAllFolders(parentId), "KojiB", parentId))
             Assert.NotEqual(created.Id, atRoot.Id)
         End Using
     End Sub
@@ -95,18 +95,18 @@ Public Class DriveModuleTests
     End Sub
 
     <Fact>
-    Public Sub SeachFile_MatchesTheExactNameUnderTheParent()
+    Public Sub SearchFile_MatchesTheExactNameUnderTheParent()
         Dim files() As Data.File = {
             New Data.File() With {.Id = "1", .Name = "CLOUD", .Parents = New List(Of String) From {"p1"}},
             New Data.File() With {.Id = "2", .Name = "CLOUD", .Parents = New List(Of String) From {"p2", "p3"}},
             New Data.File() With {.Id = "3", .Name = "cloud", .Parents = New List(Of String) From {"p4"}},
             New Data.File() With {.Id = "4", .Name = "Shared"}}
 
-        Assert.Equal("2", SeachFile(files, "CLOUD", "p3"))
-        Assert.Equal("1", SeachFile(files, "CLOUD", ""))
-        Assert.Equal("", SeachFile(files, "CLOUD", "p4"))
-        Assert.Equal("", SeachFile(files, "Shared", "p1"))
-        Assert.Equal("4", SeachFile(files, "Shared", ""))
+        Assert.Equal("2", SearchFile(files, "CLOUD", "p3"))
+        Assert.Equal("1", SearchFile(files, "CLOUD", ""))
+        Assert.Equal("", SearchFile(files, "CLOUD", "p4"))
+        Assert.Equal("", SearchFile(files, "Shared", "p1"))
+        Assert.Equal("4", SearchFile(files, "Shared", ""))
     End Sub
 
     <Fact>
