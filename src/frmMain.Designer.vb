@@ -22,106 +22,106 @@ Partial Class frmMain
     'コード エディターを使って変更しないでください。
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.Button1 = New System.Windows.Forms.Button()
-        Me.Button2 = New System.Windows.Forms.Button()
-        Me.Button3 = New System.Windows.Forms.Button()
-        Me.Button4 = New System.Windows.Forms.Button()
-        Me.Button5 = New System.Windows.Forms.Button()
-        Me.Button6 = New System.Windows.Forms.Button()
+        Me.btnAuthentication = New System.Windows.Forms.Button()
+        Me.btnUploadKojiInfo = New System.Windows.Forms.Button()
+        Me.btnImportPhoto = New System.Windows.Forms.Button()
+        Me.btnImportPhotoAuto = New System.Windows.Forms.Button()
+        Me.btnUploadFIGfiles = New System.Windows.Forms.Button()
+        Me.btnGetAllProcess = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
-        'Button1
+        'btnAuthentication
         '
-        Me.Button1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.btnAuthentication.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button1.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.Button1.Location = New System.Drawing.Point(12, 12)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(335, 40)
-        Me.Button1.TabIndex = 0
-        Me.Button1.Text = "認証を行う"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.btnAuthentication.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.btnAuthentication.Location = New System.Drawing.Point(12, 12)
+        Me.btnAuthentication.Name = "btnAuthentication"
+        Me.btnAuthentication.Size = New System.Drawing.Size(335, 40)
+        Me.btnAuthentication.TabIndex = 0
+        Me.btnAuthentication.Text = "認証を行う"
+        Me.btnAuthentication.UseVisualStyleBackColor = True
         '
-        'Button2
+        'btnUploadKojiInfo
         '
-        Me.Button2.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.btnUploadKojiInfo.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button2.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.Button2.Location = New System.Drawing.Point(12, 62)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(335, 40)
-        Me.Button2.TabIndex = 1
-        Me.Button2.Text = "体系情報のアップロードを行う"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.btnUploadKojiInfo.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.btnUploadKojiInfo.Location = New System.Drawing.Point(12, 62)
+        Me.btnUploadKojiInfo.Name = "btnUploadKojiInfo"
+        Me.btnUploadKojiInfo.Size = New System.Drawing.Size(335, 40)
+        Me.btnUploadKojiInfo.TabIndex = 1
+        Me.btnUploadKojiInfo.Text = "体系情報のアップロードを行う"
+        Me.btnUploadKojiInfo.UseVisualStyleBackColor = True
         '
-        'Button3
+        'btnImportPhoto
         '
-        Me.Button3.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.btnImportPhoto.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button3.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.Button3.Location = New System.Drawing.Point(12, 112)
-        Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(335, 40)
-        Me.Button3.TabIndex = 2
-        Me.Button3.Text = "写真の取り込みを行う"
-        Me.Button3.UseVisualStyleBackColor = True
+        Me.btnImportPhoto.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.btnImportPhoto.Location = New System.Drawing.Point(12, 112)
+        Me.btnImportPhoto.Name = "btnImportPhoto"
+        Me.btnImportPhoto.Size = New System.Drawing.Size(335, 40)
+        Me.btnImportPhoto.TabIndex = 2
+        Me.btnImportPhoto.Text = "写真の取り込みを行う"
+        Me.btnImportPhoto.UseVisualStyleBackColor = True
         '
-        'Button4
+        'btnImportPhotoAuto
         '
-        Me.Button4.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.btnImportPhotoAuto.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button4.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.Button4.Location = New System.Drawing.Point(12, 158)
-        Me.Button4.Name = "Button4"
-        Me.Button4.Size = New System.Drawing.Size(335, 40)
-        Me.Button4.TabIndex = 3
-        Me.Button4.Text = "写真の取り込みを行う(自動)"
-        Me.Button4.UseVisualStyleBackColor = True
+        Me.btnImportPhotoAuto.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.btnImportPhotoAuto.Location = New System.Drawing.Point(12, 158)
+        Me.btnImportPhotoAuto.Name = "btnImportPhotoAuto"
+        Me.btnImportPhotoAuto.Size = New System.Drawing.Size(335, 40)
+        Me.btnImportPhotoAuto.TabIndex = 3
+        Me.btnImportPhotoAuto.Text = "写真の取り込みを行う(自動)"
+        Me.btnImportPhotoAuto.UseVisualStyleBackColor = True
         '
-        'Button5
+        'btnUploadFIGfiles
         '
-        Me.Button5.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.btnUploadFIGfiles.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button5.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.Button5.Location = New System.Drawing.Point(12, 204)
-        Me.Button5.Name = "Button5"
-        Me.Button5.Size = New System.Drawing.Size(335, 40)
-        Me.Button5.TabIndex = 4
-        Me.Button5.Text = "豆図のアップロードを行う"
-        Me.Button5.UseVisualStyleBackColor = True
+        Me.btnUploadFIGfiles.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.btnUploadFIGfiles.Location = New System.Drawing.Point(12, 204)
+        Me.btnUploadFIGfiles.Name = "btnUploadFIGfiles"
+        Me.btnUploadFIGfiles.Size = New System.Drawing.Size(335, 40)
+        Me.btnUploadFIGfiles.TabIndex = 4
+        Me.btnUploadFIGfiles.Text = "豆図のアップロードを行う"
+        Me.btnUploadFIGfiles.UseVisualStyleBackColor = True
         '
-        'Button6
+        'btnGetAllProcess
         '
-        Me.Button6.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.btnGetAllProcess.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button6.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.Button6.Location = New System.Drawing.Point(12, 250)
-        Me.Button6.Name = "Button6"
-        Me.Button6.Size = New System.Drawing.Size(335, 40)
-        Me.Button6.TabIndex = 5
-        Me.Button6.Text = "ブラウザが起動しているか検知する"
-        Me.Button6.UseVisualStyleBackColor = True
+        Me.btnGetAllProcess.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.btnGetAllProcess.Location = New System.Drawing.Point(12, 250)
+        Me.btnGetAllProcess.Name = "btnGetAllProcess"
+        Me.btnGetAllProcess.Size = New System.Drawing.Size(335, 40)
+        Me.btnGetAllProcess.TabIndex = 5
+        Me.btnGetAllProcess.Text = "ブラウザが起動しているか検知する"
+        Me.btnGetAllProcess.UseVisualStyleBackColor = True
         '
         'frmMain
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(359, 329)
-        Me.Controls.Add(Me.Button6)
-        Me.Controls.Add(Me.Button5)
-        Me.Controls.Add(Me.Button4)
-        Me.Controls.Add(Me.Button3)
-        Me.Controls.Add(Me.Button2)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.btnGetAllProcess)
+        Me.Controls.Add(Me.btnUploadFIGfiles)
+        Me.Controls.Add(Me.btnImportPhotoAuto)
+        Me.Controls.Add(Me.btnImportPhoto)
+        Me.Controls.Add(Me.btnUploadKojiInfo)
+        Me.Controls.Add(Me.btnAuthentication)
         Me.Name = "frmMain"
         Me.Text = "メニュー"
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents Button2 As System.Windows.Forms.Button
-    Friend WithEvents Button3 As System.Windows.Forms.Button
-    Friend WithEvents Button4 As System.Windows.Forms.Button
-    Friend WithEvents Button5 As System.Windows.Forms.Button
-    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents btnAuthentication As System.Windows.Forms.Button
+    Friend WithEvents btnUploadKojiInfo As System.Windows.Forms.Button
+    Friend WithEvents btnImportPhoto As System.Windows.Forms.Button
+    Friend WithEvents btnImportPhotoAuto As System.Windows.Forms.Button
+    Friend WithEvents btnUploadFIGfiles As System.Windows.Forms.Button
+    Friend WithEvents btnGetAllProcess As System.Windows.Forms.Button
 End Class

@@ -15,7 +15,7 @@ Public Class frmMain
 #End Region
 
 #Region "フォーム関連イベントプロシージャ"
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+    Private Sub btnAuthentication_Click(sender As Object, e As EventArgs) Handles btnAuthentication.Click
 
         frmOAuth = New frmAuthentication
         frmOAuth.ShowDialog()
@@ -23,7 +23,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+    Private Sub btnUploadKojiInfo_Click(sender As Object, e As EventArgs) Handles btnUploadKojiInfo.Click
 
         frmup = New frmUploadKojiInfo
         frmup.ShowDialog()
@@ -31,7 +31,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
+    Private Sub btnImportPhoto_Click(sender As Object, e As EventArgs) Handles btnImportPhoto.Click
 
         ' A new instance is created on every click, so the import in Load runs again each time.
         ' ShowDialog returns once that import has finished.
@@ -41,7 +41,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
+    Private Sub btnImportPhotoAuto_Click(sender As Object, e As EventArgs) Handles btnImportPhotoAuto.Click
 
         frmimpauto = New frmImportPhoto_GD_auto
         frmimpauto.ShowDialog()
@@ -49,7 +49,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
+    Private Sub btnUploadFIGfiles_Click(sender As Object, e As EventArgs) Handles btnUploadFIGfiles.Click
 
         frmupfig = New frmUploadFIGfiles
         frmupfig.ShowDialog()
@@ -57,7 +57,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
+    Private Sub btnGetAllProcess_Click(sender As Object, e As EventArgs) Handles btnGetAllProcess.Click
 
         frmproc = New frmGetAllProcess
         frmproc.ShowDialog()

@@ -89,46 +89,34 @@ Public Class frmUploadFIGfiles
         '工事台帳がGoogleドライブに保存されている情報を取得
         Dim FolderList() As Google.Apis.Drive.v3.Data.File = GetAllFolders("")
         Dim objFolder As Google.Apis.Drive.v3.Data.File = Nothing
-        Dim buff As String = ""
-        Dim TodofukenFolderID As String = ""
-        Dim CityFolderID As String = ""
+        Dim KojiTitle As String = ""
+        Dim KojiDataFolderID As String = ""
         Dim KojiFolderID As String = ""
+        Dim CloudFolderID As String = ""
         Dim UploadFolderID As String = ""
 
         '選択中の工事台帳
-        buff = GetFileTitle(GetFilePath(CStr(GetRegValue("Recent", "File1", ""))))
+        KojiTitle = GetFileTitle(GetFilePath(CStr(GetRegValue("Recent", "File1", ""))))
 
         'Googleドライブのフォルダ一覧が取得できた場合はここを通る
         If Not IsNothing(FolderList) Then
-            TodofukenFolderID = SearchFile(FolderList, "工事データ", "")
+            KojiDataFolderID = SearchFile(FolderList, "工事データ", "")
             '必要なフォルダがない場合は作る
-            If TodofukenFolderID.Length = 0 Then
+            If KojiDataFolderID.Length = 0 Then
                 'アップルードするファイルを保存するためのフォルダーを作成する
                 objFolder = CreateFolder("工事データ", "", "")
                 If IsNothing(objFolder) Then
                     Call MsgBox("Googleドライブに連係するフォルダを作成できませんでした。", vbExclamation + vbOKOnly, "エラー")
                     GoTo CLOSEFORM_LABEL
                 End If
-                TodofukenFolderID = objFolder.Id
+                KojiDataFolderID = objFolder.Id
             End If
 
             '必要なフォルダがない場合は作る
-            CityFolderID = SearchFile(FolderList, buff, TodofukenFolderID)
-            If CityFolderID.Length = 0 Then
-                'アップルードするファイルを保存するためのフォルダーを作成する
-                objFolder = CreateFolder(buff, TodofukenFolderID, "")
-                If IsNothing(objFolder) Then
-                    Call MsgBox("Googleドライブに選択中の工事フォルダを作成できませんでした。", vbExclamation + vbOKOnly, "エラー")
-                    GoTo CLOSEFORM_LABEL
-                End If
-                CityFolderID = objFolder.Id
-            End If
-
-            '必要なフォルダがない場合は作る
-            KojiFolderID = SearchFile(FolderList, "CLOUD", CityFolderID)
+            KojiFolderID = SearchFile(FolderList, KojiTitle, KojiDataFolderID)
             If KojiFolderID.Length = 0 Then
                 'アップルードするファイルを保存するためのフォルダーを作成する
-                objFolder = CreateFolder("CLOUD", CityFolderID, "")
+                objFolder = CreateFolder(KojiTitle, KojiDataFolderID, "")
                 If IsNothing(objFolder) Then
                     Call MsgBox("Googleドライブに選択中の工事フォルダを作成できませんでした。", vbExclamation + vbOKOnly, "エラー")
                     GoTo CLOSEFORM_LABEL
@@ -137,10 +125,22 @@ Public Class frmUploadFIGfiles
             End If
 
             '必要なフォルダがない場合は作る
-            UploadFolderID = SearchFile(FolderList, "files", KojiFolderID)
+            CloudFolderID = SearchFile(FolderList, "CLOUD", KojiFolderID)
+            If CloudFolderID.Length = 0 Then
+                'アップルードするファイルを保存するためのフォルダーを作成する
+                objFolder = CreateFolder("CLOUD", KojiFolderID, "")
+                If IsNothing(objFolder) Then
+                    Call MsgBox("Googleドライブに選択中の工事フォルダを作成できませんでした。", vbExclamation + vbOKOnly, "エラー")
+                    GoTo CLOSEFORM_LABEL
+                End If
+                CloudFolderID = objFolder.Id
+            End If
+
+            '必要なフォルダがない場合は作る
+            UploadFolderID = SearchFile(FolderList, "files", CloudFolderID)
             If UploadFolderID.Length = 0 Then
                 'アップルードするファイルを保存するためのフォルダーを作成する
-                objFolder = CreateFolder("files", KojiFolderID, "")
+                objFolder = CreateFolder("files", CloudFolderID, "")
                 If IsNothing(objFolder) Then
                     Call MsgBox("Googleドライブにアップロード用のフォルダを作成できませんでした。", vbExclamation + vbOKOnly, "エラー")
                     GoTo CLOSEFORM_LABEL

@@ -129,7 +129,7 @@ Public Class frmUploadKojiInfo
         Dim sFiles() As Google.Apis.Drive.v3.Data.File = GetAllFolders("")
         Dim sFile As Google.Apis.Drive.v3.Data.File = Nothing
 
-        Dim sNewFolder As String = ""
+        Dim sKojiFolder As String = ""
 
         Dim sKojiInfoFolder As String = ""
         Dim sFigGrapFolder As String = ""
@@ -160,14 +160,14 @@ Public Class frmUploadKojiInfo
                     End If
                 End If
 
-                sNewFolder = SearchFile(sFiles, sTitle, sKojiInfoFolder)
-                If sNewFolder.Length = 0 Then
+                sKojiFolder = SearchFile(sFiles, sTitle, sKojiInfoFolder)
+                If sKojiFolder.Length = 0 Then
                     sFile = CreateFolder(sTitle, sKojiInfoFolder, "")
                     If IsNothing(sFile) Then
                         MessageBox.Show(Me, "「Googleドライブ」に選択中の工事フォルダを作成できませんでした。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Exit Sub
                     Else
-                        sNewFolder = sFile.Id
+                        sKojiFolder = sFile.Id
                     End If
                 End If
 
@@ -183,10 +183,10 @@ Public Class frmUploadKojiInfo
                     End If
                 End If
 
-                sCLOUDFolder = SearchFile(sFiles, "CLOUD", sNewFolder)
+                sCLOUDFolder = SearchFile(sFiles, "CLOUD", sKojiFolder)
 
                 If sCLOUDFolder.Length = 0 Then
-                    sFile = CreateFolder("CLOUD", sNewFolder, "")
+                    sFile = CreateFolder("CLOUD", sKojiFolder, "")
                     If IsNothing(sFile) Then
                         MessageBox.Show(Me, "「Googleドライブ」に選択中の工事フォルダを作成できませんでした。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Exit Sub

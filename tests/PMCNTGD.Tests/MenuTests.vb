@@ -34,7 +34,7 @@ Public Class MenuTests
                                        If TypeOf f Is frmMain AndAlso menu Is Nothing Then
                                            menu = DirectCast(f, frmMain)
                                            menu.BeginInvoke(Sub()
-                                                                For Each b As Button In {menu.Button1, menu.Button2, menu.Button3, menu.Button4, menu.Button5, menu.Button6}
+                                                                For Each b As Button In {menu.btnAuthentication, menu.btnUploadKojiInfo, menu.btnImportPhoto, menu.btnImportPhotoAuto, menu.btnUploadFIGfiles, menu.btnGetAllProcess}
                                                                     b.PerformClick()
                                                                 Next
                                                                 menu.Close()
