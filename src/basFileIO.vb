@@ -112,8 +112,8 @@ ExitRoutine:
 #Region "File Parsing and Search"
     ''' <summary>
     ''' Scales a byte count by powers of 1024 and appends the unit name. Only Short, Integer, Long
-    ''' and Decimal values (VarType 2, 3, 20, 14) are scaled. Any other value comes back as CStr of
-    ''' the input, with no unit.
+    ''' and Decimal values are scaled. Any other value comes back as CStr of the input, with no
+    ''' unit.
     ''' </summary>
     Public Function FormatDiskSpace(ByVal DiskSize) As String
         Dim lngType As Integer
@@ -124,7 +124,7 @@ ExitRoutine:
         On Error Resume Next
 
         lngType = VarType(DiskSize)
-        If lngType <> 2 And lngType <> 3 And lngType <> 20 And lngType <> 14 Then
+        If lngType <> VariantType.Short And lngType <> VariantType.Integer And lngType <> VariantType.Long And lngType <> VariantType.Decimal Then
             FormatDiskSpace = CStr(DiskSize)
             Exit Function
         End If

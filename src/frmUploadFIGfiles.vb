@@ -204,10 +204,10 @@ CLOSEFORM_LABEL:
                     Dim strWork As String = ""
                     strWork = "一定期間が経過しましたが応答がありませんでした。" & vbCrLf &
                     "現在認証中の方・認証作業が終了した方は「OK」を押して下さい。この作業を中断する方は「キャンセル」を押して作業を終了してください。"
-                    ' Cancel is the default button, and a return of 2 is DialogResult.Cancel.
+                    ' Cancel is the default button.
                     lngRet = MessageBox.Show(Me, strWork, "クラウド連携", MessageBoxButtons.OKCancel, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2)
 
-                    If lngRet = 2 Then
+                    If lngRet = DialogResult.Cancel Then
                         If Not OAuth2Task.IsCompleted Then
                             Try
                                 Call CancelToken.Cancel()

@@ -18,7 +18,9 @@ Module mdlMain
 
             If args.Length > 0 Then
                 If GetOSDisplayString().StartsWith("Windows 11") Then
-                    ServicePointManager.SecurityProtocol = CType(&H3F00, SecurityProtocolType)
+                    ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls11 Or
+                                                           SecurityProtocolType.Tls12 Or
+                                                           SecurityProtocolType.Tls13
                 Else
                     ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls11 Or
                                                            SecurityProtocolType.Tls12
