@@ -42,11 +42,9 @@ Module basFileExist
     Public Function IsReadOnly(ByVal lpFileName As String) As Boolean
         On Error Resume Next
         If 0 < Len(lpFileName) Then
-            ' GetAttributes raises an error for a missing path, which gives False here. The
-            ' ReadOnly, Hidden and System bits have the same values in FileAttribute and
-            ' System.IO.FileAttributes, so the mask still works after CType.
-            Dim attr As FileAttribute = CType(System.IO.File.GetAttributes(lpFileName), FileAttribute)
-            IsReadOnly = CBool(attr And FileAttribute.ReadOnly)
+            ' GetAttributes raises an error for a missing path, which gives False here.
+            Dim attr As System.IO.FileAttributes = System.IO.File.GetAttributes(lpFileName)
+            IsReadOnly = CBool(attr And System.IO.FileAttributes.ReadOnly)
         End If
         On Error GoTo 0
     End Function
@@ -55,8 +53,8 @@ Module basFileExist
     Public Function IsHidden(ByVal lpFileName As String) As Boolean
         On Error Resume Next
         If 0 < Len(lpFileName) Then
-            Dim attr As FileAttribute = CType(System.IO.File.GetAttributes(lpFileName), FileAttribute)
-            IsHidden = CBool(attr And FileAttribute.Hidden)
+            Dim attr As System.IO.FileAttributes = System.IO.File.GetAttributes(lpFileName)
+            IsHidden = CBool(attr And System.IO.FileAttributes.Hidden)
         End If
         On Error GoTo 0
     End Function
@@ -65,8 +63,8 @@ Module basFileExist
     Public Function IsSystem(ByVal lpFileName As String) As Boolean
         On Error Resume Next
         If 0 < Len(lpFileName) Then
-            Dim attr As FileAttribute = CType(System.IO.File.GetAttributes(lpFileName), FileAttribute)
-            IsSystem = CBool(attr And FileAttribute.System)
+            Dim attr As System.IO.FileAttributes = System.IO.File.GetAttributes(lpFileName)
+            IsSystem = CBool(attr And System.IO.FileAttributes.System)
         End If
         On Error GoTo 0
     End Function

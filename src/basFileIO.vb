@@ -84,9 +84,9 @@ Module basFileIO
         ' is touched. For example, with f1 and f2 present the test file is f3.
         Do
             i = i + 1
-        Loop Until System.IO.File.Exists(lpDirName & "f" & CType(i, String)) = False
+        Loop Until System.IO.File.Exists(lpDirName & "f" & i) = False
 
-        lpFileName = lpDirName & "f" & CType(i, String)
+        lpFileName = lpDirName & "f" & i
         iFile = FreeFile
         Microsoft.VisualBasic.FileOpen(iFile, lpFileName, OpenMode.Binary, OpenAccess.ReadWrite)
         FilePut(iFile, vbNullChar, -1, False)

@@ -568,7 +568,7 @@ Module basRegCtrl2
                            ByVal ValueName As String, _
                            ByVal Value As String)
         ' Stored as REG_SZ; read back with the String GetKeyValue.
-        SetKeyValue(Key, ValueName, DirectCast(Value, Object), RegistryValueKind.String)
+        SetKeyValue(Key, ValueName, Value, RegistryValueKind.String)
     End Sub
 
     '*******************************************************************
@@ -583,7 +583,7 @@ Module basRegCtrl2
                            ByVal ValueName As String, _
                            ByVal Value As Integer)
         ' Stored as a DWORD so the Integer GetKeyValue reads it without parsing text.
-        SetKeyValue(Key, ValueName, DirectCast(Value, Object), RegistryValueKind.DWord)
+        SetKeyValue(Key, ValueName, Value, RegistryValueKind.DWord)
     End Sub
 
     '*******************************************************************
@@ -598,7 +598,7 @@ Module basRegCtrl2
                            ByVal ValueName As String, _
                            ByVal Value As Long)
         ' Stored as a QWORD, which keeps the full 64-bit range that a DWORD could not hold.
-        SetKeyValue(Key, ValueName, DirectCast(Value, Object), RegistryValueKind.QWord)
+        SetKeyValue(Key, ValueName, Value, RegistryValueKind.QWord)
     End Sub
 
     '*******************************************************************
@@ -623,7 +623,7 @@ Module basRegCtrl2
             sDate = Value.ToString()
         End If
 
-        SetKeyValue(Key, ValueName, DirectCast(sDate, Object), RegistryValueKind.String)
+        SetKeyValue(Key, ValueName, sDate, RegistryValueKind.String)
 
     End Sub
 
@@ -638,11 +638,9 @@ Module basRegCtrl2
     Public Sub SetKeyValue(ByVal Key As String, _
                            ByVal ValueName As String, _
                            ByVal Value As Double)
-        Dim sRegValue As String
         ' Current-culture text, e.g. 1.5 becomes "1,5" where comma is the decimal separator.
         ' GetKeyValue(Double) parses it with the same culture.
-        sRegValue = Value.ToString()
-        SetKeyValue(Key, ValueName, DirectCast(sRegValue, Object), RegistryValueKind.String)
+        SetKeyValue(Key, ValueName, Value.ToString(), RegistryValueKind.String)
     End Sub
 
     '*******************************************************************
@@ -664,7 +662,7 @@ Module basRegCtrl2
         Else
             iValue = 0
         End If
-        SetKeyValue(Key, ValueName, DirectCast(iValue, Object), RegistryValueKind.DWord)
+        SetKeyValue(Key, ValueName, iValue, RegistryValueKind.DWord)
     End Sub
     Public Sub fncSaveRegSetting(ByVal AppName As String, _
                            ByVal Key As String, _

@@ -3,8 +3,6 @@ Imports Google.Apis.Util.Store
 Imports Google.Apis.Auth.OAuth2
 Imports System.Threading
 Public Class frmAuthentication
-    Dim UserName As String = ""
-    Dim cntTimer As Integer = 100
     Private Sub frmAuthentication_Closed(sender As Object, e As EventArgs) Handles Me.Closed
         Call Me.Hide()
         Application.DoEvents()

@@ -8,13 +8,10 @@ Public Class frmImportPhoto_GD
     ' モジュール内変数宣言:
     Private mProgress As frmProgress
     Private bDlflag As Boolean = False
-    Private fileID As String()
     Private kojiFolderId As String = ""
     Private cloudFolderId As String = ""
     Private backupFolderId As String = ""
     Private dlgTitle As String = "クラウドから取り込み"
-    Private defBrowser As String = ""
-    Private cntTimer As Integer = 100
 #End Region
 
 #Region "フォーム関連イベントプロシージャ"

@@ -8,12 +8,6 @@ Imports VB = Microsoft.VisualBasic
 ''' stores the account's e-mail and name and uploads the latest project's files.
 ''' </summary>
 Public Class frmUploadKojiInfo
-    Dim sltFileName As String = ""
-    Dim sltType As String = ""
-    Dim tmrcnt As Integer = 0
-
-
-
     Dim defBrowser As String = ""
     Dim cntTimer As Integer = 0
     Private Sub frmUploadKojiInfo_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -337,7 +331,6 @@ Public Class frmUploadKojiInfo
                         Console.WriteLine(aboutRequest.Execute().User.Kind)
                         Console.WriteLine(aboutRequest.Execute().User.Me)
                         If aboutRequest.Execute().User.EmailAddress.Length > 0 Then
-                            Dim istr As Integer = aboutRequest.Execute().User.EmailAddress.Length
                             ' E-mail and name are stored under HKCU as code page 932 (Shift_JIS)
                             ' bytes in a binary value. An empty value leaves the existing entry
                             ' unchanged.
@@ -346,7 +339,6 @@ Public Class frmUploadKojiInfo
                         End If
 
                         If aboutRequest.Execute().User.DisplayName.Length > 0 Then
-                            Dim istr As Integer = aboutRequest.Execute().User.DisplayName.Length
                             Dim wkArray() As Byte = System.Text.Encoding.GetEncoding(932).GetBytes(aboutRequest.Execute().User.DisplayName)
                             Call SetKeyValue(EnumRegKeyHandle.HKEY_CURRENT_USER, "SOFTWARE\BrateTro\PhotoManager\17.0\Cloud", "PMUseN", wkArray, Microsoft.Win32.RegistryValueKind.Binary)
                         End If
