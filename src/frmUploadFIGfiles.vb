@@ -46,19 +46,13 @@ Public Class frmUploadFIGfiles
         If Not IsNothing(service) Then
             service = Nothing
         End If
-        ' -1 means sign-in is still pending, and Closing then keeps the window. The cancel paths
-        ' set 0 before calling Close, so this message is skipped there.
-        If resultOAuth2 = -1 Then
-            Call MsgBox("認証処理が完了していません。" & vbCrLf & "認証処理を完了してから閉じてください。", vbInformation, "クラウド連携")
-            Exit Sub
-        Else
-            Me.Hide()
-            Application.DoEvents()
-        End If
+        Me.Hide()
+        Application.DoEvents()
     End Sub
 
     Private Sub frmUploadFIGfiles_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        ' The window stays while sign-in is pending, as the message asks.
+        ' The window stays while sign-in is pending (-1), as the message asks. The cancel paths set
+        ' 0 before calling Close, so they close without it.
         If resultOAuth2 = -1 Then
             Call MsgBox("認証処理が完了していません。" & vbCrLf & "認証処理を完了してから閉じてください。", vbInformation, "クラウド連携")
             e.Cancel = True
@@ -188,7 +182,7 @@ CLOSEFORM_LABEL:
                     Catch ex As Exception
 
                     End Try
-                    ' Set before Close so the Closed handler does not report sign-in as still
+                    ' Set before Close so the Closing handler does not keep the window as still
                     ' pending.
                     resultOAuth2 = 0
                 End If
